@@ -1673,6 +1673,54 @@ Public Class PELVETIX_Main
     End Property
 
 
+    ''' <summary>
+    ''' Records the new state and shows what that state shows, hiding the rest. While a dialog is
+    ''' in front (AddPackagePopup, UninstallPopup) only the package list stays, so that the progress
+    ''' view of an install shows in it.
+    ''' </summary>
+    Private Sub changeUiState(ByVal newState As myStates)
+        myState = newState
+        Dim showPackages As Boolean = newState = myStates.ShowPackages
+        Label_installed_packages.Visible = showPackages
+        Label_selectall.Visible = showPackages
+        Button_AddPackage.Visible = showPackages
+        Button_options.Visible = showPackages
+        Button_uninstall.Visible = showPackages
+        Button_CheckNew.Visible = showPackages
+        Panel_packages.Visible = showPackages Or newState = myStates.AddPackagePopup Or newState = myStates.UninstallPopup
+        Label_installing.Visible = False
+        Label_empty.Visible = False
+        Panel_dormelin_directory.Visible = newState = myStates.SelectNl2000Dir
+        Panel_firsttime.Visible = newState = myStates.FirstTimeWizard
+        Panel_package_directory.Visible = newState = myStates.SelectPackageDir
+        Panel_dormelin_options.Visible = newState = myStates.Options
+        Label_options.Visible = newState = myStates.Options
+        Panel_copyright.Visible = newState = myStates.Eula Or newState = myStates.ShowEula
+        If Panel_copyright.Visible Then
+            RichTextBox1.Text = getEulaText("copyright_en.txt")
+            CheckBox_accept.Visible = newState = myStates.Eula
+            Button_copyright.Enabled = newState = myStates.ShowEula Or CheckBox_accept.Checked
+        End If
+    End Sub
+
+    Private Sub PictureBoxEN_Click(sender As Object, e As EventArgs)
+        RichTextBox1.Text = getEulaText("copyright_en.txt")
+    End Sub
+    Private Sub PictureBoxNL_Click(sender As Object, e As EventArgs)
+        RichTextBox1.Text = getEulaText("copyright_nl.txt")
+    End Sub
+
+    ''' <summary>
+    ''' Typing "expirimental" in the notice switches the package list to its small layout.
+    ''' </summary>
+    Private Sub RichTextBox1_KeyPress(sender As Object, e As KeyPressEventArgs)
+        myFun &= e.KeyChar
+        If myFun.EndsWith("expirimental") Then
+            myExpirimentalMode = True
+            showNL2000Packages()
+        End If
+    End Sub
+
     Private Sub Button_copyright_Click(sender As Object, e As EventArgs) Handles Button_copyright.Click
         myFun = ""
         If myState = myStates.ShowEula Then

@@ -4,13 +4,14 @@ Public Module DORMELIN_enums
     ''' </summary>
     Public Enum FLIGHT_SIMULATORS
         FSX = 1
-        FSXSTEAM = 2
+        FSX_SE = 2
         ESP = 4
-        PREPAR3D = 8
-        PREPAR3DV2 = 16
-        PREPAR3DV3 = 32
-        PREPAR3DV4 = 64
+        P3D_v1 = 8
+        P3D_v2 = 16
+        P3D_v3 = 32
+        P3D_v4 = 64
         FSW = 128
+        P3D_v5 = 256
 
     End Enum
 
