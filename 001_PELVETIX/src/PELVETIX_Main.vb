@@ -136,6 +136,7 @@ Public Class PELVETIX_Main
         Log("        " + CommonApplicationData)
 
         findFlightsimulatorSoftware()
+        If myFlightSimulators.Count = 0 Then Exit Sub
 
         Log("Get DORMELIN scenery directory from registry")
         ' Opened writable because the scenery path and options are written back to this key.
