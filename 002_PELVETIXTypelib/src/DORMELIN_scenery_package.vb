@@ -289,7 +289,7 @@ Public Class DORMELIN_scenery_package
                 End If
             Next
         Else
-            myTargets.Add(CombinePath(CombinePath(destDir, DestDir), folder.Path))
+            myTargets.Add(CombinePath(CombinePath(destDir, Me.DestDir), folder.Path))
         End If
         Return myTargets
     End Function
