@@ -21,6 +21,14 @@ Public Class WindowTests
             myProgram.Control(Of Button)("Button_copyright").PerformClick()
             Assert.Equal("ShowPackages", myProgram.State)
             Assert.False(myProgram.Control(Of Panel)("Panel_copyright").Visible)
+
+            myProgram.Run("LabelEula_Click", Nothing, EventArgs.Empty)
+            For Each myKey As Char In "no expirimental"
+                Assert.False(myProgram.Field("myExpirimentalMode"))
+                myProgram.Run("RichTextBox1_KeyPress", myText, New KeyPressEventArgs(myKey))
+            Next
+            Assert.True(myProgram.Field("myExpirimentalMode"))
+            Assert.Equal("ShowPackages", myProgram.State)
         End Using
     End Sub
 

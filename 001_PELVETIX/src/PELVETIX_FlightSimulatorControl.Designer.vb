@@ -44,7 +44,7 @@ Partial Class PELVETIX_FlightSimulatorControl
         '
         'CheckBoxFsXClassic
         '
-        Me.CheckBoxFsXClassic.AutoSize = True
+        Me.CheckBoxFsXClassic.AutoSize = False
         Me.CheckBoxFsXClassic.CheckAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.CheckBoxFsXClassic.ForeColor = System.Drawing.Color.FromArgb(CType(CType(84, Byte), Integer), CType(CType(86, Byte), Integer), CType(CType(128, Byte), Integer))
         Me.CheckBoxFsXClassic.Location = New System.Drawing.Point(15, 2)
