@@ -4,14 +4,6 @@
 Public Class PackageTests
     Private Shared ReadOnly Records As String = Path.Combine(Program.DormelinDir, "nl2k_v4_InstallerData")
 
-    Private Shared Function Started(ParamArray simulators() As String) As Program
-        Dim myProgram As New Program(simulators)
-        myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-        myProgram.Start()
-        myProgram.Messages.Clear()
-        Return myProgram
-    End Function
-
     Private Shared Function PackageFile(ByVal name As String) As String
         Return Path.Combine(Program.Home, "packages", Path.GetFileNameWithoutExtension(name), name)
     End Function
@@ -23,7 +15,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub Install_unpacks_and_lists_the_package_then_uninstall_leaves_no_file()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             Program.MakePackage(PackageFile("nl2k_v4_ehdl.nl2"), "DORMELIN v4 EHDL", "DORMELIN v4.02 EHDL Deelen", "nl2k_v4_ehdl",
                                 "scenery\ehdl.bgl", "scenery\ehdl_obj.bgl", "texture\ehdl.dds")
             myProgram.Run("installPackage", PackageFile("nl2k_v4_ehdl.nl2"), True)
@@ -47,7 +39,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub Add_all_installs_every_package_in_the_subfolders_except_tree_packages()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             Program.MakePackage(PackageFile("nl2k_v4_ehle.nl2"), "DORMELIN v4 EHLE", "DORMELIN v4.01 EHLE Lelystad", "nl2k_v4_ehle", "scenery\ehle.bgl")
             Program.MakePackage(PackageFile("nl2k_v4_ehgg.nl2"), "DORMELIN v4 EHGG", "DORMELIN v4.01 EHGG Eelde", "nl2k_v4_ehgg", "scenery\ehgg.bgl")
             Program.MakePackage(PackageFile("nl2k_v4_tree_upgrade.nl2"), "DORMELIN v4 trees", "DORMELIN v4.01 trees", "nl2k_v4_trees", "scenery\trees.bgl")
@@ -62,7 +54,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub Installer_version_older_version_and_missing_prerequisite_are_refused_and_install_nothing()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             Dim myNew As DORMELIN_scenery_package = Program.MakePackage(PackageFile("nl2k_v4_ehkd.nl2"), "DORMELIN v4 EHKD", "DORMELIN v4.05 EHKD De Kooy", "nl2k_v4_ehkd", "scenery\ehkd.bgl")
             myProgram.Run("installPackage", PackageFile("nl2k_v4_ehkd.nl2"), True)
             Reload(myProgram)
@@ -91,7 +83,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub A_missing_cabinet_is_reported_and_stops_the_install()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             Program.MakePackage(PackageFile("nl2k_v4_ehte.nl2"), "DORMELIN v4 EHTE", "DORMELIN v4.01 EHTE Teuge", "nl2k_v4_ehte", "scenery\ehte.bgl")
             File.Delete(Path.ChangeExtension(PackageFile("nl2k_v4_ehte.nl2"), "001.cab"))
             myProgram.Run("installPackage", PackageFile("nl2k_v4_ehte.nl2"), True)
@@ -103,7 +95,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub Uninstall_is_refused_while_an_installed_package_requires_it()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             Program.MakePackage(PackageFile("nl2k_v4_libraries.nl2"), "DORMELIN v4.0 libraries", "DORMELIN v4.11 libraries", "nl2k_v4_libraries", "scenery\lib.bgl")
             myProgram.Run("installPackage", PackageFile("nl2k_v4_libraries.nl2"), True)
             Reload(myProgram)
@@ -124,7 +116,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub Autogen_upgrade_backs_up_the_agn_files_and_its_uninstall_restores_them()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             Program.MakePackage(PackageFile("nl2k_v4_fotoscenery_object_excludes.nl2"), "DORMELIN v4 fotoscenery", "DORMELIN v4.01 fotoscenery", "nl2k_v4_fotoscenery",
                                 "texture\a.agn", "texture\b.agn")
             myProgram.Run("installPackage", PackageFile("nl2k_v4_fotoscenery_object_excludes.nl2"), True)
@@ -148,7 +140,7 @@ Public Class PackageTests
 
     <Fact>
     Public Sub Select_all_toggles_every_row_and_a_click_toggles_one()
-        Using myProgram As Program = Started("FSX")
+        Using myProgram As Program = Program.Started("FSX")
             For Each myName As String In {"ehal", "ehbd"}
                 Program.MakePackage(PackageFile("nl2k_v4_" & myName & ".nl2"), myName, "DORMELIN v4.01 " & myName, "nl2k_v4_" & myName, "scenery\" & myName & ".bgl")
                 myProgram.Run("installPackage", PackageFile("nl2k_v4_" & myName & ".nl2"), True)

@@ -70,6 +70,17 @@ Friend Class Program
         Return Form
     End Function
 
+    ''' <summary>
+    ''' The program started on a clean machine with DormelinDir chosen as the DORMELIN folder.
+    ''' </summary>
+    Friend Shared Function Started(ParamArray simulators() As String) As Program
+        Dim myProgram As New Program(simulators)
+        myProgram.FolderChoices.Enqueue(DormelinDir)
+        myProgram.Start()
+        myProgram.Messages.Clear()
+        Return myProgram
+    End Function
+
     Friend ReadOnly Property State As String
         Get
             Return Field("myState").ToString

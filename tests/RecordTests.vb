@@ -65,9 +65,7 @@ Public Class RecordTests
 
     <Fact>
     Public Sub Cabinets_hold_at_most_cabinetSize_bytes_and_a_short_one_is_reported()
-        Using myProgram As New Program("FSX")
-            myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-            myProgram.Start()
+        Using myProgram As Program = Program.Started("FSX")
             Dim myFile As String = Path.Combine(Program.Home, "packages", "ehlw", "nl2k_v4_ehlw.nl2")
             Dim myPackage As DORMELIN_scenery_package = Program.MakePackage(myFile, "DORMELIN v4 EHLW", "DORMELIN v4.01 EHLW", "nl2k_v4_ehlw",
                                                                             "scenery\a.bgl", "scenery\b.bgl", "scenery\c.bgl")
@@ -76,7 +74,7 @@ Public Class RecordTests
             Assert.Equal(48, New FileInfo(Path.ChangeExtension(myFile, "001.cab")).Length)
             myProgram.Run("installPackage", myFile, True)
             Assert.Equal("content of scenery\c.bgl", File.ReadAllText(Path.Combine(Program.DormelinDir, "nl2k_v4_ehlw", "scenery", "c.bgl")))
-            Assert.Empty(myProgram.Messages.Skip(1))
+            Assert.Empty(myProgram.Messages)
 
             File.WriteAllText(Path.ChangeExtension(myFile, "002.cab"), "short")
             myProgram.Run("installPackage", myFile, True)
@@ -87,9 +85,7 @@ Public Class RecordTests
 
     <Fact>
     Public Sub Simulator_folder_files_go_to_each_supporting_simulator_and_leave_on_uninstall()
-        Using myProgram As New Program("FSX", "P3D_v4", "FSW")
-            myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-            myProgram.Start()
+        Using myProgram As Program = Program.Started("FSX", "P3D_v4", "FSW")
             Dim myFile As String = Path.Combine(Program.Home, "packages", "ehgr", "nl2k_v4_ehgr.nl2")
             Dim myPackage As DORMELIN_scenery_package = Program.MakePackage(myFile, "DORMELIN v4 EHGR", "DORMELIN v4.01 EHGR", "nl2k_v4_ehgr",
                                                                             "scenery\ehgr.bgl", "%FS%\Effects\ehgr_light.fx")

@@ -9,9 +9,7 @@ Public Class RulesTests
     End Function
 
     Private Shared Function Started(ByVal ParamArray packages() As DORMELIN_scenery_package) As Program
-        Dim myProgram As New Program("FSX", "P3D_v4")
-        myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-        myProgram.Start()
+        Dim myProgram As Program = Program.Started("FSX", "P3D_v4")
         Dim myPackages As Collection = CType(myProgram.Field("myPackages"), Collection)
         For Each myPackage As DORMELIN_scenery_package In packages
             myPackages.Add(myPackage)

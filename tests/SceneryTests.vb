@@ -7,13 +7,6 @@ Public Class SceneryTests
     Private Shared ReadOnly FsxCfg As String = "/usr/share/Microsoft/FSX/Scenery.CFG"
     Private Shared ReadOnly P3dCfg As String = "/usr/share/Lockheed Martin/Prepar3D v4/Scenery.CFG"
 
-    Private Shared Function Started() As Program
-        Dim myProgram As New Program("FSX", "P3D_v4")
-        myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-        myProgram.Start()
-        Return myProgram
-    End Function
-
     Private Shared Sub Install(ByVal program As Program, ByVal identifier As String, ByVal name As String, ByVal title As String)
         Dim myFile As String = Path.Combine(Program.Home, "packages", identifier, "nl2k_v4_" & identifier & ".nl2")
         Program.MakePackage(myFile, name, title, "nl2k_v4_" & identifier, "scenery\" & identifier & ".bgl")
@@ -38,7 +31,7 @@ Public Class SceneryTests
 
     <Fact>
     Public Sub Areas_go_above_the_simulators_own_in_priority_order_and_uninstall_closes_the_gap()
-        Using myProgram As Program = Started()
+        Using myProgram As Program = Program.Started("FSX", "P3D_v4")
             Install(myProgram, "libraries", "DORMELIN v4.0 libraries", "DORMELIN v4.11 libraries")
             Install(myProgram, "eham", "DORMELIN v4 EHAM", "DORMELIN v4.03 EHAM Schiphol")
             For Each myCfg As String In {FsxCfg, P3dCfg}
@@ -58,7 +51,7 @@ Public Class SceneryTests
 
     <Fact>
     Public Sub Switching_off_and_on_changes_Active_and_a_reinstall_keeps_it_off()
-        Using myProgram As Program = Started()
+        Using myProgram As Program = Program.Started("FSX", "P3D_v4")
             Install(myProgram, "ehbk", "DORMELIN v4 EHBK", "DORMELIN v4.01 EHBK Maastricht")
             CheckBox(myProgram, "DORMELIN v4 EHBK", FLIGHT_SIMULATORS.P3D_v4).Checked = False
             Assert.Equal("DORMELIN v4 EHBK 4 FALSE", Areas(P3dCfg).Last)
@@ -79,7 +72,7 @@ Public Class SceneryTests
 
     <Fact>
     Public Sub A_library_package_adds_both_light_objects_once_and_keeps_the_original()
-        Using myProgram As Program = Started()
+        Using myProgram As Program = Program.Started("FSX", "P3D_v4")
             Dim myXml As String = Path.Combine(Program.Home, "simulators", "FSX", "Autogen", "default.xml")
             Dim myOriginal As String = File.ReadAllText(myXml)
             Install(myProgram, "libraries", "DORMELIN v4.0 libraries", "DORMELIN v4.11 libraries")

@@ -6,9 +6,7 @@ Imports Microsoft.Win32
 Public Class StartTests
     <Fact>
     Public Sub Start_finds_each_installed_simulator_and_loads_its_scenery_cfg()
-        Using myProgram As New Program("FSX", "P3D_v4")
-            myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-            myProgram.Start()
+        Using myProgram As Program = Program.Started("FSX", "P3D_v4")
             Dim mySimulators = CType(myProgram.Field("myFlightSimulators"), List(Of DORMELIN_flight_simulator))
             Assert.Equal({"FSX", "P3D_v4"}, mySimulators.Select(Function(f) f.SimulatorType.ToString))
             Assert.Equal(Path.Combine(Program.Home, "simulators", "P3D_v4"), mySimulators(1).ExePath)

@@ -6,9 +6,7 @@ Imports Microsoft.Win32
 Public Class WindowTests
     <Fact>
     Public Sub Notice_switches_language_and_Next_returns_to_the_list()
-        Using myProgram As New Program("FSX")
-            myProgram.FolderChoices.Enqueue(Program.Home)
-            myProgram.Start()
+        Using myProgram As Program = Program.Started("FSX")
             Dim myText As RichTextBox = myProgram.Control(Of RichTextBox)("RichTextBox1")
             myProgram.Run("LabelEula_Click", Nothing, EventArgs.Empty)
             Assert.True(myProgram.Control(Of Panel)("Panel_copyright").Visible)
@@ -34,9 +32,7 @@ Public Class WindowTests
 
     <Fact>
     Public Sub Fifth_double_click_on_the_notice_opens_the_log_which_only_hides_on_close()
-        Using myProgram As New Program("FSX")
-            myProgram.FolderChoices.Enqueue(Program.Home)
-            myProgram.Start()
+        Using myProgram As Program = Program.Started("FSX")
             Dim myLog As Form = CType(myProgram.Field("myLog"), Form)
             For i = 1 To 4
                 myProgram.Run("RichTextBox1_DoubleClick", Nothing, EventArgs.Empty)
@@ -61,9 +57,7 @@ Public Class WindowTests
     ''' </summary>
     <Fact>
     Public Sub Options_are_saved_and_switch_the_winter_and_xmas_files()
-        Using myProgram As New Program("FSX")
-            myProgram.FolderChoices.Enqueue(Program.DormelinDir)
-            myProgram.Start()
+        Using myProgram As Program = Program.Started("FSX")
             Dim myLib As String = Path.Combine(Program.DormelinDir, "nl2k_v4_libraries", "scenery")
             Dim myResample As String = Path.Combine(Program.DormelinDir, "nl2k_v4_resample_ut", "scenery")
             Directory.CreateDirectory(myLib)
