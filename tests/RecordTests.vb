@@ -64,6 +64,16 @@ Public Class RecordTests
     End Sub
 
     <Fact>
+    Public Sub An_install_stops_before_the_next_file_once_ShuttingDown_is_set()
+        Dim myFile As String = Path.Combine(Program.Home, "packages", "ehst", "nl2k_v4_ehst.nl2")
+        Dim myPackage As DORMELIN_scenery_package = Program.MakePackage(myFile, "DORMELIN v4 EHST", "DORMELIN v4.01 EHST", "nl2k_v4_ehst", "scenery\a.bgl", "scenery\b.bgl")
+        Dim myTarget As String = Path.Combine(Program.Home, "shutdown")
+        AddHandler myPackage.ProgressFilename, Sub(name) myPackage.ShuttingDown = True
+        myPackage.installPackage(myFile, myTarget, New List(Of DORMELIN_flight_simulator), True)
+        Assert.Equal({"a.bgl"}, Directory.GetFiles(myTarget, "*", SearchOption.AllDirectories).Select(Function(f) Path.GetFileName(f)))
+    End Sub
+
+    <Fact>
     Public Sub Cabinets_hold_at_most_cabinetSize_bytes_and_a_short_one_is_reported()
         Using myProgram As Program = Program.Started("FSX")
             Dim myFile As String = Path.Combine(Program.Home, "packages", "ehlw", "nl2k_v4_ehlw.nl2")
