@@ -37,6 +37,23 @@ Public Class PackageTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The install's progress view: its stripes fill by the value's share of the range.
+    ''' </summary>
+    <Fact>
+    Public Sub Progress_stripes_fill_by_the_share_of_the_range()
+        Using myProgress As New PELVETIX_Progressbar
+            Dim myBar As ProgressBar = myProgress.Controls.OfType(Of VE_progressbar).Single.Controls.OfType(Of ProgressBar).Single
+            myProgress.Minimum = 50
+            myProgress.Maximum = 100
+            myProgress.Value = 75
+            Assert.Equal({CInt(0.5 * (myBar.Width - 2))}, myBar.Controls.OfType(Of Label).Select(Function(l) l.Width).Distinct)
+            myProgress.Maximum = 50
+            myProgress.Value = 50
+            Assert.Equal({0}, myBar.Controls.OfType(Of Label).Select(Function(l) l.Width).Distinct)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Add_all_installs_every_package_in_the_subfolders_except_tree_packages()
         Using myProgram As Program = Program.Started("FSX")

@@ -16,7 +16,6 @@ Public Class PELVETIX_Installer_package_control
     Private myPackage As DORMELIN_scenery_package
 
     Private mySelected As Boolean
-    Private myGr As Graphics
     Private myUsercontrolsHeight As Integer
 
     ''' <summary>
@@ -112,6 +111,7 @@ Public Class PELVETIX_Installer_package_control
                 Label_description.Text = .Comment
 
                 If .Bmp Is Nothing = False Then
+                    If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                     PictureBox1.Image = .Bmp.Clone
                 End If
 
@@ -215,7 +215,6 @@ Public Class PELVETIX_Installer_package_control
     ''' </summary>
     Private Sub PELVETIX_Installer_package_control_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        myGr = Me.CreateGraphics
         SelectControl(False, MouseButtons.None)
         sizer(False)
     End Sub
@@ -291,15 +290,17 @@ Public Class PELVETIX_Installer_package_control
     End Sub
 
     Private Sub PELVETIX_Installer_package_control_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+        Dim myPen As New Pen(Color.FromArgb(84, 86, 128))
         If mySelected = True Then
 
             ' The width and height are reduced by 1 so the right and bottom edges stay inside the
             ' client area.
-            myGr.DrawRectangle(New Pen(Color.FromArgb(84, 86, 128)), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+            e.Graphics.DrawRectangle(myPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
         Else
-            myGr.DrawLine(New Pen(Color.FromArgb(84, 86, 128)), 0, 0, Me.Width, 0)
-            myGr.DrawLine(New Pen(Color.FromArgb(84, 86, 128)), 0, Me.Height - 1, Me.Width - 1, Me.Height - 1)
+            e.Graphics.DrawLine(myPen, 0, 0, Me.Width, 0)
+            e.Graphics.DrawLine(myPen, 0, Me.Height - 1, Me.Width - 1, Me.Height - 1)
         End If
+        myPen.Dispose()
     End Sub
 
     ''' <summary>

@@ -175,8 +175,11 @@ Public Class PELVETIX_Main
                     Next
                 End If
                 Log("Cleanup old directory")
-                ' The old DORMELIN folder under CommonApplicationData is removed after the copy.
-                System.IO.Directory.Delete(CommonApplicationData & "\DORMELIN", True)
+                ' The old DORMELIN folder under CommonApplicationData is removed after the copy, and
+                ' kept when no install path exists to copy to.
+                If System.IO.Directory.Exists(myNL2000Directory) Then
+                    System.IO.Directory.Delete(CommonApplicationData & "\DORMELIN", True)
+                End If
 
                 Log("Save new path in registry")
                 If Not myNL2000Directory Is Nothing Then
@@ -647,10 +650,11 @@ Public Class PELVETIX_Main
     End Sub
 
     ''' <summary>
-    ''' Only the per-simulator Warning flags are cleared. WarningConflict is left as it was.
+    ''' Clears WarningConflict and the per-simulator Warning flags.
     ''' </summary>
     Private Sub ResetConflicts()
         For Each myPackage As DORMELIN_scenery_package In myPackages
+            myPackage.WarningConflict = False
             For Each myFs As DORMELIN_enums.FLIGHT_SIMULATORS In [Enum].GetValues(GetType(DORMELIN_enums.FLIGHT_SIMULATORS))
                 myPackage.SimulatorData(myFs).Warning = False
             Next
@@ -763,14 +767,14 @@ Public Class PELVETIX_Main
         For Each pack As DORMELIN_scenery_package In myPackages
             If Not pack.Title Is Nothing Then
                 If pack.Title.Contains("libraries") Then
-                    ' Compares the first ten characters, "DORMELIN v4." or "DORMELIN v5.", so any v4
-                    ' or v5 library title qualifies before its version is checked.
-                    If pack.Title.Substring(0, 10) = myLibrary4Name.Substring(0, 10) Then
+                    ' Matches the first twelve characters, "DORMELIN v4." or "DORMELIN v5.", so a
+                    ' library's version is only checked against its own major version.
+                    If pack.Title.StartsWith(myLibrary4Name.Substring(0, 12)) Then
                         If getVersion(pack) >= myLibrary4Required Then
                             myLibrary4Found = True
                         End If
                     End If
-                    If pack.Title.Substring(0, 10) = myLibrary5Name.Substring(0, 10) Then
+                    If pack.Title.StartsWith(myLibrary5Name.Substring(0, 12)) Then
                         If getVersion(pack) >= myLibrary5Required Then
                             myLibrary5Found = True
                         End If
@@ -896,7 +900,7 @@ Public Class PELVETIX_Main
                                 If tmp Then
                                     If myWarningText = "" Then
 
-                                        If Not IsNothing(myCheckPack.Title) Then
+                                        If Not IsNothing(Package.Title) Then
                                             myWarningText = "Unable to uninstall  """ & Package.Title & """." &
                                                 vbCrLf & "Package is required for:" & vbCrLf
                                         Else
@@ -1110,7 +1114,7 @@ Public Class PELVETIX_Main
             Dim myPriority As Integer = myKnownPackages.getPriority(System.IO.Path.GetFileName(filename))
 
             Dim myPrereqParts() = myPackage.Prerequired.Split(",")
-            Dim prereqCounter As Integer = 0
+            Dim prereqFound(myPrereqParts.Length - 1) As Boolean
             Dim instPackage As DORMELIN_scenery_package = Nothing
             If Not myPackage.IsUpdatePackage Then
 
@@ -1147,25 +1151,26 @@ Public Class PELVETIX_Main
                         ' other package
                     End If
                     ' Every installed package is tested against every comma-separated prerequisite
-                    ' part, and each hit adds one. This includes hits from the same-name package.
+                    ' part, and a hit marks that part found. This includes hits from the same-name
+                    ' package.
                     For g = 0 To myPrereqParts.Length - 1
                         If Not IsNothing(myCheckPack.Title) Then
                             If CheckPreRequirement(myCheckPack.Title, myPrereqParts(g)) Or
                             CheckPreRequirement(myCheckPack.Name, myPrereqParts(g)) Then
-                                prereqCounter += 1
+                                prereqFound(g) = True
                             End If
                         Else
                             If CheckPreRequirement(myCheckPack.Name, myPrereqParts(g)) Then
-                                prereqCounter += 1
+                                prereqFound(g) = True
                             End If
                         End If
                     Next g
 
                 Next myCheckPack
-                ' The install goes ahead once the hit count reaches the number of parts. Example:
-                ' Prerequired "A,B" needs at least two hits. An empty Prerequired splits into one
-                ' empty part and never blocks.
-                If myPrereqParts(0) <> "" AndAlso prereqCounter < myPrereqParts.Length Then
+                ' The install goes ahead once every part is found. Example: Prerequired "A,B" needs
+                ' a hit on A and a hit on B. An empty Prerequired splits into one empty part and
+                ' never blocks.
+                If myPrereqParts(0) <> "" AndAlso Array.IndexOf(prereqFound, False) <> -1 Then
                     If Not IsNothing(myPackage.Title) Then
                         If Not skipmessages Then
                             MsgBox("Unable to install  """ & myPackage.Title & """." & vbCrLf &
@@ -1771,10 +1776,12 @@ Public Class PELVETIX_Main
     ''' PictureBox3 double-click. Label_Version itself is hidden in screenSizer.
     ''' </summary>
     Private Sub DrawLabel()
-        PictureBox1.CreateGraphics().DrawString(Label_Version.Text,
+        Using myGraphics As Graphics = PictureBox1.CreateGraphics(), myBrush As New SolidBrush(Label_Version.ForeColor)
+            myGraphics.DrawString(Label_Version.Text,
                        Label_Version.Font,
-                       New SolidBrush(Label_Version.ForeColor),
+                       myBrush,
                        610, 84)
+        End Using
     End Sub
     ''' <summary>
     ''' The hash list starts with a comma, for example ",12,34".

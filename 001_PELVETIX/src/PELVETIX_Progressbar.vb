@@ -6,8 +6,6 @@ Imports System.Drawing.Image
 ''' write-only and pass straight to the child controls.
 ''' </summary>
 Public Class PELVETIX_Progressbar
-    Private myGr As Graphics
-
     Public WriteOnly Property package() As DORMELIN_scenery_package
         Set(ByVal Value As DORMELIN_scenery_package)
             Label_Name.Text = Value.Name
@@ -15,7 +13,8 @@ Public Class PELVETIX_Progressbar
             If Not IsNothing(Value.Title) AndAlso Value.Title.Trim <> "" Then
                 Label_Name.Text = Value.Title
             End If
-            ' The picture box gets a clone, not Bmp itself.
+            ' The picture box gets a clone, not Bmp itself; an earlier clone is released.
+            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
             PictureBox1.Image = CType(Value.Bmp.Clone, Drawing.Image)
         End Set
     End Property
@@ -43,7 +42,6 @@ Public Class PELVETIX_Progressbar
     Private Sub PELVETIX_Progressbar_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.BackColor = Color.White
 
-        myGr = Me.CreateGraphics()
         PictureBox1.Top = 4
         ' The picture gets a 4 px margin above and below: with the designer's 98 px picture the
         ' control is 106 px high.
@@ -56,7 +54,9 @@ Public Class PELVETIX_Progressbar
 
     Private Sub PELVETIX_Progressbar_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
             ' Top and bottom border lines, in the same colour as the labels.
-            myGr.DrawLine(New System.Drawing.Pen(Color.FromArgb(84, 86, 128)), 0, 0, Me.Width, 0)
-            myGr.DrawLine(New System.Drawing.Pen(Color.FromArgb(84, 86, 128)), 0, Me.Height - 1, Me.Width - 1, Me.Height - 1)
+            Using myPen As New System.Drawing.Pen(Color.FromArgb(84, 86, 128))
+                e.Graphics.DrawLine(myPen, 0, 0, Me.Width, 0)
+                e.Graphics.DrawLine(myPen, 0, Me.Height - 1, Me.Width - 1, Me.Height - 1)
+            End Using
     End Sub
 End Class

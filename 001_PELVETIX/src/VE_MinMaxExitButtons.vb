@@ -29,7 +29,11 @@ Public Class VE_MinMaxExitButtons
             Return Me.myButtonType
         End Get
         Set(value As ButtonTypes)
-            ' Nothing here hides a picture shown by an earlier value.
+            ' A picture shown by an earlier value is hidden first.
+            picMin.Visible = False
+            picMax.Visible = False
+            picHelp.Visible = False
+            picExit.Visible = False
             Select Case value
                 Case ButtonTypes.MinButton
                     With picMin

@@ -31,12 +31,12 @@ Public Class VE_progressbar
         ' With the 23-pixel bar, (23 - 4) / 3 is about 6.33, so each stripe is 6 high.
         Dim myHeight As Double = (prb1.Height - 2 * myGap - 2) / 3
         Dim myWidth As Double
-        If myValue = 0 Then
+        If myValue = myMinimum Then
             myWidth = 0
         Else
-            ' Width scales myValue by the range span inside a 1-pixel border: value 50, range 0 to
-            ' 100, bar width 288 gives 0.5 * 286 = 143.
-            myWidth = (myValue / (myMaximum - myMinimum)) * (prb1.Width - 2)
+            ' Width scales myValue's offset from Minimum by the range span inside a 1-pixel border:
+            ' value 75, range 50 to 100, bar width 288 gives 0.5 * 286 = 143.
+            myWidth = ((myValue - myMinimum) / (myMaximum - myMinimum)) * (prb1.Width - 2)
         End If
 
         With lblRed
