@@ -60,10 +60,15 @@ Public Class PackageTests
             Program.MakePackage(PackageFile("nl2k_v4_ehle.nl2"), "DORMELIN v4 EHLE", "DORMELIN v4.01 EHLE Lelystad", "nl2k_v4_ehle", "scenery\ehle.bgl")
             Program.MakePackage(PackageFile("nl2k_v4_ehgg.nl2"), "DORMELIN v4 EHGG", "DORMELIN v4.01 EHGG Eelde", "nl2k_v4_ehgg", "scenery\ehgg.bgl")
             Program.MakePackage(PackageFile("nl2k_v4_tree_upgrade.nl2"), "DORMELIN v4 trees", "DORMELIN v4.01 trees", "nl2k_v4_trees", "scenery\trees.bgl")
+            ' An older EHLE in a folder that comes first is replaced, and its package file stays.
+            Dim myOlder As String = Path.Combine(Program.Home, "packages", "z_older", "nl2k_v4_ehle.nl2")
+            Program.MakePackage(myOlder, "DORMELIN v4 EHLE", "DORMELIN v4.00 EHLE Lelystad", "nl2k_v4_ehle", "scenery\ehle.bgl")
             myProgram.Run("AddAllPackages", Path.Combine(Program.Home, "packages"))
             Assert.Empty(myProgram.Messages)
+            Assert.True(File.Exists(myOlder))
             Reload(myProgram)
             Assert.Equal({"DORMELIN v4 EHGG", "DORMELIN v4 EHLE"}, myProgram.Packages.Select(Function(p) p.Name).OrderBy(Function(n) n))
+            Assert.Equal("DORMELIN v4.01 EHLE Lelystad", myProgram.Packages.Single(Function(p) p.Name = "DORMELIN v4 EHLE").Title)
             Assert.True(File.Exists(Path.Combine(Program.DormelinDir, "nl2k_v4_ehgg", "scenery", "ehgg.bgl")))
             Assert.False(Directory.Exists(Path.Combine(Program.DormelinDir, "nl2k_v4_trees")))
         End Using

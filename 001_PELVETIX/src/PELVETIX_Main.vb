@@ -1300,8 +1300,10 @@ Public Class PELVETIX_Main
                     End If
 
                     ' The record keeps the source file name because getPriority and the conflict
-                    ' list match on file names.
-                    myPackage.savePackage(myPackagesPath & "\" & System.IO.Path.GetFileName(filename), False, 0)
+                    ' list match on file names. FileName points at the record, so a later reinstall
+                    ' removes the record and not the source package.
+                    myPackage.FileName = myPackagesPath & "\" & System.IO.Path.GetFileName(filename)
+                    myPackage.savePackage(myPackage.FileName, False, 0)
                     ' Collection keys must be unique. Add throws if this name key is still
                     ' present.
                     myPackages.Add(myPackage, myPackage.Name)
