@@ -11,7 +11,7 @@ Public Class PELVETIX_FlightSimulatorControl
             myFlightSimulator = value
             ' The value must not be Nothing, or this line throws after the field has already been
             ' stored.
-            Me.LabelFsXClassic.Text = myFlightSimulator.SimulatorType.ToString.ToLower
+            Me.LabelSimulator.Text = myFlightSimulator.SimulatorType.ToString.ToLower
         End Set
         Get
             Return myFlightSimulator
@@ -23,31 +23,31 @@ Public Class PELVETIX_FlightSimulatorControl
     ''' </summary>
     Public WriteOnly Property CheckboxChecked() As Boolean
         Set(ByVal value As Boolean)
-            Me.CheckBoxFsXClassic.Checked = value
+            Me.CheckBoxSimulator.Checked = value
         End Set
     End Property
 
     Public WriteOnly Property CheckboxEnabled() As Boolean
         Set(ByVal value As Boolean)
-            Me.CheckBoxFsXClassic.Enabled = value
+            Me.CheckBoxSimulator.Enabled = value
         End Set
     End Property
 
     Public WriteOnly Property LabelVisible() As Boolean
         Set(ByVal value As Boolean)
-            Me.LabelFsXClassic.Visible = value
+            Me.LabelSimulator.Visible = value
         End Set
     End Property
 
     Public WriteOnly Property CheckboxVisible() As Boolean
         Set(ByVal value As Boolean)
-            Me.CheckBoxFsXClassic.Visible = value
+            Me.CheckBoxSimulator.Visible = value
         End Set
     End Property
 
     Public WriteOnly Property PictureBoxVisible() As Boolean
         Set(ByVal value As Boolean)
-            Me.PictureBoxWarningFsXClassic.Visible = value
+            Me.PictureBoxWarning.Visible = value
         End Set
     End Property
 
@@ -55,14 +55,14 @@ Public Class PELVETIX_FlightSimulatorControl
         Set(ByVal value As String)
             ' The tip is attached to the warning icon only, so it appears only while
             ' PictureBoxVisible is True.
-            Me.ToolTip1.SetToolTip(Me.PictureBoxWarningFsXClassic, value)
+            Me.ToolTip1.SetToolTip(Me.PictureBoxWarning, value)
         End Set
     End Property
 
-    Private Sub CheckBoxFsXClassic_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxFsXClassic.CheckedChanged
+    Private Sub CheckBoxSimulator_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxSimulator.CheckedChanged
         ' Also fires when CheckboxChecked changes the box from code, and passes Nothing if
         ' FlightSimulator has not been set yet.
-        RaiseEvent CheckBoxChanged(Me.myFlightSimulator, CheckBoxFsXClassic.Checked)
+        RaiseEvent CheckBoxChanged(Me.myFlightSimulator, CheckBoxSimulator.Checked)
     End Sub
 
     ''' <summary>
@@ -71,12 +71,12 @@ Public Class PELVETIX_FlightSimulatorControl
     Public Sub SelectControl(ByVal value As Boolean)
         If value = True Then
             Me.BackColor = Color.LightGray
-            Me.CheckBoxFsXClassic.BackColor = Color.LightGray
-            Me.LabelFsXClassic.BackColor = Color.LightGray
+            Me.CheckBoxSimulator.BackColor = Color.LightGray
+            Me.LabelSimulator.BackColor = Color.LightGray
         Else
             Me.BackColor = Color.White
-            Me.CheckBoxFsXClassic.BackColor = Color.White
-            Me.LabelFsXClassic.BackColor = Color.White
+            Me.CheckBoxSimulator.BackColor = Color.White
+            Me.LabelSimulator.BackColor = Color.White
         End If
     End Sub
 
