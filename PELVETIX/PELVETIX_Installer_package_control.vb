@@ -41,7 +41,7 @@ Public Class PELVETIX_Installer_package_control
     Private Sub initUserControls()
         myFlightSimulatorControls = New List(Of PELVETIX_FlightSimulatorControl)
 
-        Dim Top As Single = 1
+        Dim myTop As Single = 1
         For Each flightSimulator As DORMELIN_flight_simulator In myFlightSimulators
 
             Dim valid = True
@@ -59,26 +59,26 @@ Public Class PELVETIX_Installer_package_control
             If valid = True Then
                 Dim uc As New PELVETIX_FlightSimulatorControl
                 uc.FlightSimulator = flightSimulator
-                uc.Top = Top
+                uc.Top = myTop
                 uc.Left = Me.Width - uc.Width - 1
-                AddHandler uc.CheckBoxChanged, AddressOf uc1_CheckboxChanged
-                Top += uc.Height
+                AddHandler uc.CheckBoxChanged, AddressOf uc_CheckboxChanged
+                myTop += uc.Height
                 Me.Controls.Add(uc)
                 myFlightSimulatorControls.Add(uc)
             End If
         Next
 
-        ' Top still at its start value means no row was added.
-        If Top = 1 Then
-            Dim nuttinfound As New Label
-            nuttinfound.Text = "No supported Flightsimulators found"
-            nuttinfound.ForeColor = Color.Red
-            nuttinfound.Top = Top
-            nuttinfound.Width = 180
-            nuttinfound.Left = Me.Width - nuttinfound.Width
-            Me.Controls.Add(nuttinfound)
+        ' myTop still at its start value means no row was added.
+        If myTop = 1 Then
+            Dim myNoSimulatorsLabel As New Label
+            myNoSimulatorsLabel.Text = "No supported Flightsimulators found"
+            myNoSimulatorsLabel.ForeColor = Color.Red
+            myNoSimulatorsLabel.Top = myTop
+            myNoSimulatorsLabel.Width = 180
+            myNoSimulatorsLabel.Left = Me.Width - myNoSimulatorsLabel.Width
+            Me.Controls.Add(myNoSimulatorsLabel)
         End If
-        myUsercontrolsHeight = Top
+        myUsercontrolsHeight = myTop
         myUsercontrolsHeight = 20 'usercontrol size
 
     End Sub
@@ -255,7 +255,7 @@ Public Class PELVETIX_Installer_package_control
     ''' <summary>
     ''' The package is updated before the event is raised, so listeners read the new IsActive value.
     ''' </summary>
-    Private Sub uc1_CheckboxChanged(flightSimulator As DORMELIN_flight_simulator, newValue As Boolean)
+    Private Sub uc_CheckboxChanged(flightSimulator As DORMELIN_flight_simulator, newValue As Boolean)
         If IsNothing(myPackage) = False Then
             myPackage.SimulatorData(flightSimulator.SimulatorType).IsActive = newValue
             RaiseEvent CheckBoxChanged(myPackage, flightSimulator, newValue)
