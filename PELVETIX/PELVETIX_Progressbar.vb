@@ -1,6 +1,4 @@
 Imports PELVETIX_Typelib
-Imports System.Drawing.Drawing2D
-Imports System.Drawing.Image
 ''' <summary>
 ''' Shows one package's picture, title, progress bar and file-progress text. All properties are
 ''' write-only and pass straight to the child controls.
@@ -15,7 +13,7 @@ Public Class PELVETIX_Progressbar
             End If
             ' The picture box gets a clone, not Bmp itself; an earlier clone is released.
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
-            PictureBox1.Image = CType(Value.Bmp.Clone, Drawing.Image)
+            PictureBox1.Image = Value.Bmp.Clone
         End Set
     End Property
     Public WriteOnly Property Minimum As Long
