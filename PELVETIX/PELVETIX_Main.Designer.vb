@@ -72,11 +72,11 @@ Partial Class PELVETIX_Main
         Me.Panel_dormelin_options = New System.Windows.Forms.Panel()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Button_back = New System.Windows.Forms.Button()
-        Me.CheckBox_activate_xmas = New System.Windows.Forms.CheckBox()
+        Me.CheckBox_activate_winter_wonderland = New System.Windows.Forms.CheckBox()
         Me.PictureBox5 = New System.Windows.Forms.PictureBox()
         Me.Button_apply_options = New System.Windows.Forms.Button()
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.CheckBox_activate_xmas2 = New System.Windows.Forms.CheckBox()
+        Me.CheckBox_activate_xmas = New System.Windows.Forms.CheckBox()
         Me.Label_options = New System.Windows.Forms.Label()
         Me.Button_donate = New System.Windows.Forms.Button()
         Me.Button_website = New System.Windows.Forms.Button()
@@ -562,7 +562,7 @@ Partial Class PELVETIX_Main
         '
         Me.Panel_dormelin_options.Controls.Add(Me.Label4)
         Me.Panel_dormelin_options.Controls.Add(Me.Button_back)
-        Me.Panel_dormelin_options.Controls.Add(Me.CheckBox_activate_xmas)
+        Me.Panel_dormelin_options.Controls.Add(Me.CheckBox_activate_winter_wonderland)
         Me.Panel_dormelin_options.Controls.Add(Me.PictureBox5)
         Me.Panel_dormelin_options.Controls.Add(Me.Button_apply_options)
         Me.Panel_dormelin_options.Controls.Add(Me.Panel1)
@@ -593,15 +593,15 @@ Partial Class PELVETIX_Main
         Me.Button_back.Text = "Cancel"
         Me.Button_back.UseVisualStyleBackColor = True
         '
-        'CheckBox_activate_xmas
+        'CheckBox_activate_winter_wonderland
         '
-        Me.CheckBox_activate_xmas.AutoSize = True
-        Me.CheckBox_activate_xmas.Location = New System.Drawing.Point(132, 6)
-        Me.CheckBox_activate_xmas.Name = "CheckBox_activate_xmas"
-        Me.CheckBox_activate_xmas.Size = New System.Drawing.Size(195, 17)
-        Me.CheckBox_activate_xmas.TabIndex = 19
-        Me.CheckBox_activate_xmas.Text = "Activate DORMELIN winter wonderland"
-        Me.CheckBox_activate_xmas.UseVisualStyleBackColor = True
+        Me.CheckBox_activate_winter_wonderland.AutoSize = True
+        Me.CheckBox_activate_winter_wonderland.Location = New System.Drawing.Point(132, 6)
+        Me.CheckBox_activate_winter_wonderland.Name = "CheckBox_activate_winter_wonderland"
+        Me.CheckBox_activate_winter_wonderland.Size = New System.Drawing.Size(195, 17)
+        Me.CheckBox_activate_winter_wonderland.TabIndex = 19
+        Me.CheckBox_activate_winter_wonderland.Text = "Activate DORMELIN winter wonderland"
+        Me.CheckBox_activate_winter_wonderland.UseVisualStyleBackColor = True
         '
         'PictureBox5
         '
@@ -629,21 +629,21 @@ Partial Class PELVETIX_Main
         'Panel1
         '
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.Panel1.Controls.Add(Me.CheckBox_activate_xmas2)
+        Me.Panel1.Controls.Add(Me.CheckBox_activate_xmas)
         Me.Panel1.Location = New System.Drawing.Point(-10, 0)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(541, 92)
         Me.Panel1.TabIndex = 22
         '
-        'CheckBox_activate_xmas2
+        'CheckBox_activate_xmas
         '
-        Me.CheckBox_activate_xmas2.AutoSize = True
-        Me.CheckBox_activate_xmas2.Location = New System.Drawing.Point(141, 25)
-        Me.CheckBox_activate_xmas2.Name = "CheckBox_activate_xmas2"
-        Me.CheckBox_activate_xmas2.Size = New System.Drawing.Size(174, 17)
-        Me.CheckBox_activate_xmas2.TabIndex = 23
-        Me.CheckBox_activate_xmas2.Text = "Activate DORMELIN xmas features"
-        Me.CheckBox_activate_xmas2.UseVisualStyleBackColor = True
+        Me.CheckBox_activate_xmas.AutoSize = True
+        Me.CheckBox_activate_xmas.Location = New System.Drawing.Point(141, 25)
+        Me.CheckBox_activate_xmas.Name = "CheckBox_activate_xmas"
+        Me.CheckBox_activate_xmas.Size = New System.Drawing.Size(174, 17)
+        Me.CheckBox_activate_xmas.TabIndex = 23
+        Me.CheckBox_activate_xmas.Text = "Activate DORMELIN xmas features"
+        Me.CheckBox_activate_xmas.UseVisualStyleBackColor = True
         '
         'Label_options
         '
@@ -845,7 +845,7 @@ Partial Class PELVETIX_Main
     Friend WithEvents Panel_dormelin_options As System.Windows.Forms.Panel
     Friend WithEvents Button_apply_options As Button
     Friend WithEvents Label_options As System.Windows.Forms.Label
-    Friend WithEvents CheckBox_activate_xmas As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_activate_winter_wonderland As System.Windows.Forms.CheckBox
     Friend WithEvents PictureBox5 As PictureBox
     Friend WithEvents Button_back As System.Windows.Forms.Button
     Friend WithEvents Label4 As System.Windows.Forms.Label
@@ -853,5 +853,5 @@ Partial Class PELVETIX_Main
     Friend WithEvents Button_website As Button
     Friend WithEvents Panel1 As Panel
     Friend WithEvents Button_AddAllPackages As Button
-    Friend WithEvents CheckBox_activate_xmas2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_activate_xmas As System.Windows.Forms.CheckBox
 End Class

@@ -14,7 +14,7 @@ Public Class PELVETIX_Main
     ''' <summary>
     ''' When True, package controls use their small layout and the panel narrows to 400 pixels.
     ''' </summary>
-    Private myExpirimentalMode As Boolean = False
+    Private myExperimentalMode As Boolean = False
     Private myKnownPackages As New DORMELIN_KnownPackages
     Private myKnownPackageConflicts As New DORMELIN_KnownPackageConflicts
 
@@ -50,7 +50,6 @@ Public Class PELVETIX_Main
     Private myX As Single
     Private myY As Single
     Private mySelectAll As Boolean
-    Private myGr As Graphics
     Private myExit As Boolean
     Private myFun As String
 
@@ -75,12 +74,12 @@ Public Class PELVETIX_Main
 
     End Enum
     Private myState As myStates = myStates.Unknown
-    Private u_progress As PELVETIX_Progressbar
+    Private myProgress As PELVETIX_Progressbar
 
     Private myNL2000Directory As String
 
     Private myNL2000Options As New DORMELIN_Options
-    Private myNL2000ResampeBgls As New DORMELIN_resample_bgls
+    Private myNL2000ResampleBgls As New DORMELIN_resample_bgls
     Private myLog As New PELVETIX_Debuginfo
 
     Public Sub New()
@@ -339,22 +338,22 @@ Public Class PELVETIX_Main
         myRightPictureBox.Height = Me.Height
         myRightPictureBox.Width = myBorderSize
         myRightPictureBox.Top = 0
-        myRightPictureBox.Left = Me.Width - 1
+        myRightPictureBox.Left = Me.Width - myBorderSize
         myRightPictureBox.BackColor = myBorderColor
 
-        Dim myButtonPictureBox As New PictureBox
-        myButtonPictureBox.Height = myBorderSize
-        myButtonPictureBox.Width = Me.Width
-        myButtonPictureBox.Top = Me.Height - 1
-        myButtonPictureBox.Left = 0
-        myButtonPictureBox.BackColor = myBorderColor
+        Dim myBottomPictureBox As New PictureBox
+        myBottomPictureBox.Height = myBorderSize
+        myBottomPictureBox.Width = Me.Width
+        myBottomPictureBox.Top = Me.Height - myBorderSize
+        myBottomPictureBox.Left = 0
+        myBottomPictureBox.BackColor = myBorderColor
 
         Me.Controls.Add(myLeftPictureBox)
         Me.Controls.Add(myRightPictureBox)
-        Me.Controls.Add(myButtonPictureBox)
+        Me.Controls.Add(myBottomPictureBox)
         myLeftPictureBox.BringToFront()
         myRightPictureBox.BringToFront()
-        myButtonPictureBox.BringToFront()
+        myBottomPictureBox.BringToFront()
 
         Label_Version.Text = myVersionText
 
@@ -704,30 +703,30 @@ Public Class PELVETIX_Main
         For i = 1 To 250
             For Each myPackage As DORMELIN_scenery_package In myPackages
                 If myKnownPackages.getPriority(System.IO.Path.GetFileName(myPackage.FileName)) = i Then
-                    Dim ctrl1 As New PELVETIX_Installer_package_control
-                    ctrl1.flightSimulators = myFlightSimulators
-                    ctrl1.Package = myPackage
-                    Panel_packages.Controls.Add(ctrl1)
-                    myUcs.Add(ctrl1)
-                    ctrl1.Top = myTop
-                    AddHandler ctrl1.CheckBoxChanged, AddressOf SetStateRequest
-                    AddHandler ctrl1.Selected, AddressOf SelectRequest
-                    AddHandler ctrl1.Deselected, AddressOf DeselectRequest
+                    Dim myControl As New PELVETIX_Installer_package_control
+                    myControl.flightSimulators = myFlightSimulators
+                    myControl.Package = myPackage
+                    Panel_packages.Controls.Add(myControl)
+                    myUcs.Add(myControl)
+                    myControl.Top = myTop
+                    AddHandler myControl.CheckBoxChanged, AddressOf SetStateRequest
+                    AddHandler myControl.Selected, AddressOf SelectRequest
+                    AddHandler myControl.Deselected, AddressOf DeselectRequest
 
-                    If myExpirimentalMode Then
-                        ctrl1.setSmallControl()
-                        ctrl1.Width = 398
+                    If myExperimentalMode Then
+                        myControl.setSmallControl()
+                        myControl.Width = 398
                         Panel_packages.Width = 400
                     Else
                         ' A control grows when its inner controls come within 11 pixels of its
                         ' bottom. Height 100 with usercontrolsHeight 95 gives 95 > 89, so Height
                         ' becomes 105.
-                        If ctrl1.usercontrolsHeight > ctrl1.Height - 11 Then
-                            ctrl1.Height = ctrl1.usercontrolsHeight + 10
+                        If myControl.usercontrolsHeight > myControl.Height - 11 Then
+                            myControl.Height = myControl.usercontrolsHeight + 10
                         End If
                     End If
                     ' Each control starts one pixel above the bottom edge of the previous one.
-                    myTop += ctrl1.Height - 1
+                    myTop += myControl.Height - 1
 
                     If myPackage.Name.ToLower.Contains("lights_upgrade") Then
                         MessageBox.Show("The nl2k_V4_lights_upgrade package is obsolete, please remove this package.")
@@ -792,24 +791,24 @@ Public Class PELVETIX_Main
                 Fs.SimulatorType = DORMELIN_enums.FLIGHT_SIMULATORS.P3D_v1 Or
                 Fs.SimulatorType = DORMELIN_enums.FLIGHT_SIMULATORS.P3D_v3 Then
                 If Not myLibrary4Found Then
-                    Dim ctrl1 As New NL2000V4_LibraryWarning
-                    ctrl1.SetText("Warning: You need to install " & myLibrary4Name &
+                    Dim myWarning As New NL2000V4_LibraryWarning
+                    myWarning.SetText("Warning: You need to install " & myLibrary4Name &
                                   " or higher for " & Fs.SimulatorType.ToString.Replace("FLIGHT_SIMULATORS.", ""))
-                    Panel_packages.Controls.Add(ctrl1)
-                    ctrl1.Top = myTop
+                    Panel_packages.Controls.Add(myWarning)
+                    myWarning.Top = myTop
                     ' Each warning moves myTop down by its height plus one pixel, while package
                     ' controls overlap by one pixel.
-                    myTop += ctrl1.Height - 1 + 2
+                    myTop += myWarning.Height - 1 + 2
                 End If
             End If
             If Fs.SimulatorType = DORMELIN_enums.FLIGHT_SIMULATORS.P3D_v4 Then
                 If Not myLibrary5Found Then
-                    Dim ctrl1 As New NL2000V4_LibraryWarning
-                    ctrl1.SetText("Warning: You need to install " & myLibrary5Name &
+                    Dim myWarning As New NL2000V4_LibraryWarning
+                    myWarning.SetText("Warning: You need to install " & myLibrary5Name &
                                   " or higher for " & Fs.SimulatorType.ToString.Replace("FLIGHT_SIMULATORS.", ""))
-                    Panel_packages.Controls.Add(ctrl1)
-                    ctrl1.Top = myTop
-                    myTop += ctrl1.Height - 1 + 2
+                    Panel_packages.Controls.Add(myWarning)
+                    myWarning.Top = myTop
+                    myTop += myWarning.Height - 1 + 2
                 End If
             End If
 
@@ -888,16 +887,16 @@ Public Class PELVETIX_Main
                         Dim myPrereqParts() = myCheckPack.Prerequired.Split(",")
                         If myPrereqParts(0) <> "" Then
                             For t = 0 To myPrereqParts.Length - 1
-                                Dim tmp As Boolean = False
+                                Dim myIsRequired As Boolean = False
                                 If CheckPreRequirement(Package.Name, myPrereqParts(t)) Then
-                                    tmp = True
+                                    myIsRequired = True
                                 End If
                                 If Not IsNothing(Package.Title) Then
                                     If CheckPreRequirement(Package.Title, myPrereqParts(t)) Then
-                                        tmp = True
+                                        myIsRequired = True
                                     End If
                                 End If
-                                If tmp Then
+                                If myIsRequired Then
                                     If myWarningText = "" Then
 
                                         If Not IsNothing(Package.Title) Then
@@ -1013,8 +1012,8 @@ Public Class PELVETIX_Main
 
                 ' Winter wonderland is turned off while installing, so package files land beside
                 ' the summer set of .bgl names. The saved value is put back and applied
-                ' afterwards. myxmasactive holds the winter-wonderland value, not the Xmas value.
-                Dim myxmasactive = myNL2000Options.WinterWonderlandActive
+                ' afterwards.
+                Dim myWinterWonderlandActive = myNL2000Options.WinterWonderlandActive
                 If myNL2000Options.WinterWonderlandActive = "1" Then
                     myNL2000Options.WinterWonderlandActive = "0"
                     ApplyOptions()
@@ -1037,7 +1036,7 @@ Public Class PELVETIX_Main
                     Next
                 Next
 
-                myNL2000Options.WinterWonderlandActive = myxmasactive
+                myNL2000Options.WinterWonderlandActive = myWinterWonderlandActive
                 ApplyOptions()
                 readNL2000Packages(myPackagesPath)
                 showNL2000Packages()
@@ -1124,23 +1123,23 @@ Public Class PELVETIX_Main
                         If getVersion(myCheckPack) > getVersion(myPackage) Then
 
 
-                            Dim pack1 As String
-                            Dim pack2 As String
+                            Dim myNewTitle As String
+                            Dim myInstalledTitle As String
                             If Not IsNothing(myPackage.Title) Then
-                                pack1 = myPackage.Title
+                                myNewTitle = myPackage.Title
                             Else
-                                pack1 = myPackage.Name
+                                myNewTitle = myPackage.Name
                             End If
                             If Not IsNothing(myCheckPack.Title) Then
-                                pack2 = myCheckPack.Title
+                                myInstalledTitle = myCheckPack.Title
                             Else
-                                pack2 = myCheckPack.Name
+                                myInstalledTitle = myCheckPack.Name
                             End If
                             Me.Cursor = Cursors.Default
                             If Not skipmessages Then
-                                MsgBox("Unable to replace """ & pack2 & """" & vbCrLf &
-                                   "by a previous version """ & pack1 & """." & vbCrLf &
-                                   "If you realy want to replace this package by an older version, please uninstall """ & pack2 & """ first.")
+                                MsgBox("Unable to replace """ & myInstalledTitle & """" & vbCrLf &
+                                   "by a previous version """ & myNewTitle & """." & vbCrLf &
+                                   "If you realy want to replace this package by an older version, please uninstall """ & myInstalledTitle & """ first.")
                             End If
                             Exit Sub
                         Else
@@ -1234,16 +1233,16 @@ Public Class PELVETIX_Main
                 Label_installed_packages.Visible = False
                 Label_installing.Visible = True
 
-                u_progress = New PELVETIX_Progressbar()
-                u_progress.package = myPackage
+                myProgress = New PELVETIX_Progressbar()
+                myProgress.package = myPackage
                 Panel_packages.Controls.Clear()
-                Panel_packages.Controls.Add(u_progress)
-                u_progress.Top = 0
-                u_progress.Minimum = 0
-                u_progress.Maximum = 100
-                u_progress.Value = 0
-                Panel_packages.ScrollControlIntoView(u_progress)
-                myTop += u_progress.Height
+                Panel_packages.Controls.Add(myProgress)
+                myProgress.Top = 0
+                myProgress.Minimum = 0
+                myProgress.Maximum = 100
+                myProgress.Value = 0
+                Panel_packages.ScrollControlIntoView(myProgress)
+                myTop += myProgress.Height
                 Application.DoEvents()
 
                 ' The .agn backup is made only when no backup folder exists yet. Installing the
@@ -1453,11 +1452,11 @@ Public Class PELVETIX_Main
     ''' The install runs on the UI thread. DoEvents lets the progress bar repaint between events.
     ''' </summary>
     Private Sub InstallProgress(ByVal value As Integer)
-        u_progress.Value = value
+        myProgress.Value = value
         Application.DoEvents()
     End Sub
     Private Sub InstallFilename(ByVal filename As String)
-        u_progress.FileProgress = filename
+        myProgress.FileProgress = filename
         Application.DoEvents()
     End Sub
     Private Sub ShowError(message As String)
@@ -1497,9 +1496,8 @@ Public Class PELVETIX_Main
         Else
             Dim myDir As String = TextBox_dormelin_directory.Text
             If Not System.IO.Directory.Exists(myDir) Then
-                Dim tmp As MsgBoxResult = MsgBox("Directory " & myDir & " not found, " +
-                                                 "create a new directory?", MsgBoxStyle.YesNo)
-                If tmp = MsgBoxResult.Yes Then
+                If MsgBox("Directory " & myDir & " not found, " +
+                          "create a new directory?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     myNL2000Directory = TextBox_dormelin_directory.Text
                     changeUiState(myStates.AddPackagePopup)
                 End If
@@ -1513,7 +1511,7 @@ Public Class PELVETIX_Main
     ''' <summary>
     ''' ShuttingDown asks a running install to stop, and myExit ends the wait loop in Init.
     ''' </summary>
-    Private Sub VE_MinMaxExitButtons1_buttonPressedExit() Handles VE_ExitButton.buttonPressedExit
+    Private Sub VE_ExitButton_buttonPressedExit() Handles VE_ExitButton.buttonPressedExit
         If Not IsNothing(myPackage) Then
             myPackage.ShuttingDown = True
         End If
@@ -1521,7 +1519,7 @@ Public Class PELVETIX_Main
         Application.Exit()
 
     End Sub
-    Private Sub VE_MinMaxExitButtons1_buttonPressedMin() Handles VE_MinButton.buttonPressedMin
+    Private Sub VE_MinButton_buttonPressedMin() Handles VE_MinButton.buttonPressedMin
         Me.WindowState = FormWindowState.Minimized
     End Sub
     Private Sub PictureBox1_MouseDown(sender As Object, e As MouseEventArgs) Handles PictureBox1.MouseDown
@@ -1724,7 +1722,7 @@ Public Class PELVETIX_Main
     Private Sub RichTextBox1_KeyPress(sender As Object, e As KeyPressEventArgs)
         myFun &= e.KeyChar
         If myFun.EndsWith("expirimental") Then
-            myExpirimentalMode = True
+            myExperimentalMode = True
             showNL2000Packages()
         End If
     End Sub
@@ -1815,10 +1813,8 @@ Public Class PELVETIX_Main
     Private Function GetSize(ByVal directory As String) As Long
         Dim myRet As Long = 0
         If System.IO.Directory.Exists(directory) Then
-            Dim myFiles() As String = System.IO.Directory.GetFiles(directory)
-            For Each myFile As String In myFiles
-                Dim fi As New System.IO.FileInfo(myFile)
-                myRet += fi.Length
+            For Each myFile As String In System.IO.Directory.GetFiles(directory)
+                myRet += New System.IO.FileInfo(myFile).Length
             Next
         End If
         Return myRet
@@ -1835,12 +1831,12 @@ Public Class PELVETIX_Main
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
-        If CheckBox_activate_xmas.Checked Then
+        If CheckBox_activate_winter_wonderland.Checked Then
             myNL2000Options.WinterWonderlandActive = "1"
         Else
             myNL2000Options.WinterWonderlandActive = "0"
         End If
-        If CheckBox_activate_xmas2.Checked Then
+        If CheckBox_activate_xmas.Checked Then
             myNL2000Options.XmasActive = "1"
         Else
             myNL2000Options.XmasActive = "0"
@@ -1857,14 +1853,14 @@ Public Class PELVETIX_Main
 
     Private Sub Button_options_Click(sender As Object, e As EventArgs) Handles Button_options.Click
         If myNL2000Options.WinterWonderlandActive = "1" Then
+            CheckBox_activate_winter_wonderland.Checked = True
+        Else
+            CheckBox_activate_winter_wonderland.Checked = False
+        End If
+        If myNL2000Options.XmasActive = "1" Then
             CheckBox_activate_xmas.Checked = True
         Else
             CheckBox_activate_xmas.Checked = False
-        End If
-        If myNL2000Options.XmasActive = "1" Then
-            CheckBox_activate_xmas2.Checked = True
-        Else
-            CheckBox_activate_xmas2.Checked = False
         End If
         changeUiState(myStates.Options)
     End Sub
@@ -1876,7 +1872,7 @@ Public Class PELVETIX_Main
     ''' ResampleBglsSummer becomes area.snow.
     ''' </summary>
     Private Sub ApplyOptions()
-        For Each myFileName As String In myNL2000ResampeBgls.ResampleBglsSummer
+        For Each myFileName As String In myNL2000ResampleBgls.ResampleBglsSummer
             If myNL2000Options.WinterWonderlandActive = "1" Then
                 FileMoveUltra(myNL2000Directory & "\" & myFileName & ".bgl",
                               myNL2000Directory & "\" & myFileName & ".snow")
@@ -1885,7 +1881,7 @@ Public Class PELVETIX_Main
                               myNL2000Directory & "\" & myFileName & ".bgl")
             End If
         Next
-        For Each myFileName As String In myNL2000ResampeBgls.ResampleBglsWinter
+        For Each myFileName As String In myNL2000ResampleBgls.ResampleBglsWinter
             If myNL2000Options.WinterWonderlandActive <> "1" Then
                 FileMoveUltra(myNL2000Directory & "\" & myFileName & ".bgl",
                               myNL2000Directory & "\" & myFileName & ".summer")
@@ -1898,8 +1894,8 @@ Public Class PELVETIX_Main
         ' In each resample area's scenery folder the same swap works on name suffixes. Winter on
         ' turns x_1m.bgl into x_1m.summer and x_1m_snow.snow into x_1m_snow.bgl. Winter off
         ' reverses both.
-        For Each myDirc As String In myNL2000ResampeBgls.ResampleDirs
-            Dim myDir As String = myNL2000Directory & "\" & myDirc & "\" & "scenery"
+        For Each myResampleDir As String In myNL2000ResampleBgls.ResampleDirs
+            Dim myDir As String = myNL2000Directory & "\" & myResampleDir & "\" & "scenery"
             If System.IO.Directory.Exists(myDir) Then
                 For Each myFileName As String In System.IO.Directory.GetFiles(myDir)
                     If myNL2000Options.WinterWonderlandActive = "1" Then
@@ -2027,7 +2023,7 @@ Public Class PELVETIX_Main
     ''' suppressed. Winter wonderland is switched off and restored as in addPackage.
     ''' </summary>
     Private Sub AddAllPackages(ByVal packagepath As String)
-        Dim myxmasactive = myNL2000Options.WinterWonderlandActive
+        Dim myWinterWonderlandActive = myNL2000Options.WinterWonderlandActive
         If myNL2000Options.WinterWonderlandActive = "1" Then
             myNL2000Options.WinterWonderlandActive = "0"
             ApplyOptions()
@@ -2064,7 +2060,7 @@ Public Class PELVETIX_Main
             Next
         Next
 
-        myNL2000Options.WinterWonderlandActive = myxmasactive
+        myNL2000Options.WinterWonderlandActive = myWinterWonderlandActive
         ApplyOptions()
     End Sub
 

@@ -22,10 +22,10 @@ Public Class WindowTests
 
             myProgram.Run("LabelEula_Click", Nothing, EventArgs.Empty)
             For Each myKey As Char In "no expirimental"
-                Assert.False(myProgram.Field("myExpirimentalMode"))
+                Assert.False(myProgram.Field("myExperimentalMode"))
                 myProgram.Run("RichTextBox1_KeyPress", myText, New KeyPressEventArgs(myKey))
             Next
-            Assert.True(myProgram.Field("myExpirimentalMode"))
+            Assert.True(myProgram.Field("myExperimentalMode"))
             Assert.Equal("ShowPackages", myProgram.State)
         End Using
     End Sub
@@ -71,8 +71,8 @@ Public Class WindowTests
 
             myProgram.Control(Of Button)("Button_options").PerformClick()
             Assert.True(myProgram.Control(Of Panel)("Panel_dormelin_options").Visible)
+            myProgram.Control(Of CheckBox)("CheckBox_activate_winter_wonderland").Checked = True
             myProgram.Control(Of CheckBox)("CheckBox_activate_xmas").Checked = True
-            myProgram.Control(Of CheckBox)("CheckBox_activate_xmas2").Checked = True
             myProgram.Control(Of Button)("Button_apply_options").PerformClick()
 
             Dim myKey As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\DORMELIN\DORMELIN installer")
@@ -85,9 +85,9 @@ Public Class WindowTests
                          Directory.GetFiles(myResample).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal))
 
             myProgram.Control(Of Button)("Button_options").PerformClick()
-            Assert.True(myProgram.Control(Of CheckBox)("CheckBox_activate_xmas").Checked)
+            Assert.True(myProgram.Control(Of CheckBox)("CheckBox_activate_winter_wonderland").Checked)
+            myProgram.Control(Of CheckBox)("CheckBox_activate_winter_wonderland").Checked = False
             myProgram.Control(Of CheckBox)("CheckBox_activate_xmas").Checked = False
-            myProgram.Control(Of CheckBox)("CheckBox_activate_xmas2").Checked = False
             myProgram.Control(Of Button)("Button_apply_options").PerformClick()
             Dim myBack As String() = {"dormelin_landclass_summer.bgl", "dormelin_landclass_winter.summer", "dormelin_runway_lampen_lib.bgl", "kerstboom.xmas"}
             Assert.Equal(myBack, myBack.Where(Function(f) File.Exists(Path.Combine(myLib, f))))
