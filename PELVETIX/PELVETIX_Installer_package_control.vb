@@ -96,7 +96,7 @@ Public Class PELVETIX_Installer_package_control
             myPackage = value
             ' Rows are built only on the first assignment. Later packages reuse them, so
             ' simulators added afterwards get no row.
-            If (myFlightSimulatorControls Is Nothing) = True Then
+            If myFlightSimulatorControls Is Nothing Then
                 Call initUserControls()
             End If
 
@@ -110,7 +110,7 @@ Public Class PELVETIX_Installer_package_control
 
                 Label_description.Text = .Comment
 
-                If .Bmp Is Nothing = False Then
+                If .Bmp IsNot Nothing Then
                     If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                     PictureBox1.Image = .Bmp.Clone
                 End If

@@ -513,7 +513,7 @@ Public Class PELVETIX_Main
             ' becomes "C:\FSX\".
             fs.ExePath = Replace(CStr(myRegistryKey.GetValue("AppPath")), "\\", "\")
             If fs.ExePath <> "" Then
-                fs.ExePath = fs.ExePath.Replace(System.Text.Encoding.ASCII.GetChars({0}), "")
+                fs.ExePath = fs.ExePath.Replace(vbNullChar, "")
                 If fs.ExePath <> "" Then
                     Log("        ExecPath: " + fs.ExePath)
                     If System.IO.Directory.Exists(fs.ExePath) Then
@@ -532,7 +532,7 @@ Public Class PELVETIX_Main
             Log("                Found in CurrentUser, OK")
             fs.ExePath = Replace(CStr(myRegistryKey.GetValue("AppPath")), "\\", "\")
             If fs.ExePath <> "" Then
-                fs.ExePath = fs.ExePath.Replace(System.Text.Encoding.ASCII.GetChars({0}), "")
+                fs.ExePath = fs.ExePath.Replace(vbNullChar, "")
                 If fs.ExePath <> "" Then
                     Log("        ExecPath: " + fs.ExePath)
                     If System.IO.Directory.Exists(fs.ExePath) Then

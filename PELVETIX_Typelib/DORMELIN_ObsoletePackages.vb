@@ -1,8 +1,8 @@
 Public Class DORMELIN_ObsoletePackages
 	''' <summary>
-	''' Returns a Boolean boxed as Object. Any unlisted name, including Nothing, yields False.
+	''' Any unlisted name, including Nothing, yields False.
 	''' </summary>
-	Public Shared Function IsObsolete(ByVal packagename As String, ByVal packagetitle As String) As Object
+	Public Shared Function IsObsolete(ByVal packagename As String, ByVal packagetitle As String) As Boolean
 
 		If packagename = "DORMELIN v4.0 libraries" Then Return True
 
